@@ -14,10 +14,11 @@ Public Class IniReader
     ByVal lpReturnedString As String, _
     ByVal nSize As Integer, _
     ByVal lpFileName As String) As Integer
+    ' Key and value go in as plain strings that are not copied back, so either may be Nothing.
     Declare Function WritePrivateProfileString Lib "kernel32.dll" Alias _
     "WritePrivateProfileStringA" (ByVal lpApplicationName As String, _
-    ByVal lpKeyName As String, _
-    ByVal lpString As String, _
+    <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+    <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpString As String, _
     ByVal lpFileName As String) As Integer
     Declare Function GetPrivateProfileSection Lib "kernel32.dll" Alias _
     "GetPrivateProfileSectionA" (ByVal lpApplicationName As String, _

@@ -312,7 +312,7 @@ Public Class PadderDialog
             infn = infn + " (" + CStr(fcount) + ")"
         End If
         outlist.Add(infn)
-        outfn = outpath + "\" + infn + ".jpg"
+        outfn = IO.Path.Combine(outpath, infn + ".jpg")
 
         Dim myImageCodecInfo As ImageCodecInfo
         Dim myEncoder As System.Drawing.Imaging.Encoder

@@ -457,8 +457,7 @@ Partial Class PicturePadderForm
         '
         'HelpProvider1
         '
-        Me.HelpProvider1.HelpNamespace = "C:\Users\SampleUser\Documents\Visual Studio 2008\Projects\VBasic\MyImageTools\Picture P" & _
-            "adder\PicturePadder.chm"
+        Me.HelpProvider1.HelpNamespace = IO.Path.Combine(My.Application.Info.DirectoryPath, "PicturePadder.chm")
         '
         'PicturePadderForm
         '

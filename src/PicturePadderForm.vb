@@ -31,7 +31,7 @@ Public Class PicturePadderForm
         ' Incoming files are listed before the buttons are refreshed. The output folder is set
         ' here regardless of saved settings.
         CheckCommandLineArgsForImages(My.Application.CommandLineArgs)
-        OutFolder.Text = System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "\New folder"
+        OutFolder.Text = IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "New folder")
         UpdateButtons()
 
     End Sub
@@ -200,7 +200,7 @@ Public Class PicturePadderForm
         If deletetempfiles Then
             ' Deletion keys on this folder prefix. Files anywhere else are never deleted, so
             ' passing user-chosen files here only removes them from the list.
-            Dim temploc As String = Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\Temp\Picasa3\"
+            Dim temploc As String = IO.Path.Combine(Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData), "Temp", "Picasa3") & IO.Path.DirectorySeparatorChar
             Dim containstemp As Boolean = False
             For Each filepath As String In filelist
                 ' This scan only decides whether any path mentions the temp folder. The loop below
