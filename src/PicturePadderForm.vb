@@ -153,12 +153,14 @@ Public Class PicturePadderForm
     End Sub
     Private Sub RemoveSelectedFiles()
         Dim nulllist As New List(Of String)
-        ' Each pass removes the first selected item, because removing an item shrinks
-        ' SelectedItems and would break an index or For Each loop.
-        Do While FileList.SelectedItems.Count > 0
-            nulllist.Add(CType(FileList.SelectedItems(0), String))
-            FileList.Items.Remove(FileList.SelectedItems(0))
-        Loop
+        ' The selection is copied before anything is removed, because removing an item changes
+        ' SelectedItems (Mono's ListBox clears it) and would break a loop over it.
+        For Each filename As String In FileList.SelectedItems
+            nulllist.Add(filename)
+        Next
+        For Each filename As String In nulllist
+            FileList.Items.Remove(filename)
+        Next
         If nulllist.Count > 0 Then DeleteTemporaryFiles(nulllist)
         UpdateButtons()
 
