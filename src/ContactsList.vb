@@ -25,10 +25,11 @@ Public Class ContactsList
       For Each row In Set1.Tables("contact").Rows
         cont = New Contact
 
-        If row.Table.Columns.Contains(MyPicasaSettings.IdTag) Then
+        ' A row lacks the attributes that only other rows have; those read as null.
+        If row.Table.Columns.Contains(MyPicasaSettings.IdTag) AndAlso Not row.IsNull(MyPicasaSettings.IdTag) Then
           cont.Id = row.Item(MyPicasaSettings.IdTag)
         End If
-        If row.Table.Columns.Contains(MyPicasaSettings.NameTag) Then
+        If row.Table.Columns.Contains(MyPicasaSettings.NameTag) AndAlso Not row.IsNull(MyPicasaSettings.NameTag) Then
           Dim nm As String = row.Item(MyPicasaSettings.NameTag)
           ' Entities are turned back with &amp; last, so "&amp;lt;" becomes "&lt;" and not "<".
           ' This undoes the escaping that AddContact writes.
@@ -39,22 +40,22 @@ Public Class ContactsList
           nm = nm.Replace("&amp;", "&")
           cont.Name = nm
         End If
-        If row.Table.Columns.Contains(MyPicasaSettings.NickNameTag) Then
+        If row.Table.Columns.Contains(MyPicasaSettings.NickNameTag) AndAlso Not row.IsNull(MyPicasaSettings.NickNameTag) Then
           cont.NickName = row.Item(MyPicasaSettings.NickNameTag)
         End If
-        If row.Table.Columns.Contains(MyPicasaSettings.ModifiedTag) Then
+        If row.Table.Columns.Contains(MyPicasaSettings.ModifiedTag) AndAlso Not row.IsNull(MyPicasaSettings.ModifiedTag) Then
           cont.Modified_Time = row.Item(MyPicasaSettings.ModifiedTag)
         End If
-        If row.Table.Columns.Contains(MyPicasaSettings.SyncTag) Then
+        If row.Table.Columns.Contains(MyPicasaSettings.SyncTag) AndAlso Not row.IsNull(MyPicasaSettings.SyncTag) Then
           cont.Sync_Enabled = row.Item(MyPicasaSettings.SyncTag)
         End If
-        If row.Table.Columns.Contains(MyPicasaSettings.LocalTag) Then
+        If row.Table.Columns.Contains(MyPicasaSettings.LocalTag) AndAlso Not row.IsNull(MyPicasaSettings.LocalTag) Then
           cont.Local_Contact = row.Item(MyPicasaSettings.LocalTag)
         End If
 
         ' Rows without an Id are dropped, and for a repeated Id only the first row is kept, so
         ' Contacts and Lookup always hold the same entries.
-        If (Not cont.Id Is Nothing AndAlso Not Lookup.ContainsKey(cont.Id)) Then
+        If (cont.Id <> "" AndAlso Not Lookup.ContainsKey(cont.Id)) Then
           Contacts.Add(cont)
           Lookup.Add(key:=cont.Id, value:=cont)
         End If
