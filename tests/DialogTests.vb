@@ -1,6 +1,6 @@
 ''' <summary>
-''' Options > Settings, Options > Picasa Specific Settings and Help > About, opened from the main
-''' window's menus.
+''' Options > Settings, Options > Picasa Specific Settings, Help > Contents and Help > About,
+''' opened from the main window's menus.
 ''' </summary>
 Public Class DialogTests
     Implements IDisposable
@@ -103,6 +103,23 @@ Public Class DialogTests
         Assert.NotNull(about.LogoPictureBox.Image)
         about.OKButton.PerformClick()
         Assert.False(about.Visible)
+    End Sub
+
+    <Fact>
+    Sub HelpContentsOpensTheHelpFileBesideTheProgram()
+        Dim viewer As String = Path.Combine(NewFolder("Help"), "viewer")
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & viewer & ".args""" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & viewer & """").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        form.ContentsToolStripMenuItem.PerformClick()
+        Dim waited As Integer = 0
+        While Not File.Exists(viewer & ".args") And waited < 100
+            Threading.Thread.Sleep(50)
+            waited += 1
+        End While
+        Dim help As String = File.ReadAllText(viewer & ".args").Trim()
+        Assert.Equal(Path.Combine(Path.GetDirectoryName(GetType(PicturePadderForm).Assembly.Location), "PicturePadder.chm"), help)
+        Assert.Equal("ITSF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(help), 0, 4))
     End Sub
 
 End Class
