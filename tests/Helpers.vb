@@ -84,11 +84,21 @@ Friend Module Helpers
     ''' of answers; a window that opens inside an answer gets the answer after it.
     ''' </summary>
     Sub Answering(ByVal show As Action, ByVal ParamArray answers() As Action(Of Form))
-        Dim known As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim known As New List(Of Form)(before)
         Dim waiting As New Queue(Of Action(Of Form))(answers)
         Dim unexpected As New List(Of String)
+        Dim ticks As Integer = 0
         Using timer As New Timer With {.Interval = 100}
             AddHandler timer.Tick, Sub()
+                                       ' After 20 seconds every window it opened is closed, so show returns.
+                                       ticks += 1
+                                       If ticks = 200 Then
+                                           unexpected.Add("still open after 20 seconds")
+                                           For Each window As Form In Application.OpenForms.Cast(Of Form)().Except(before).ToList()
+                                               window.BeginInvoke(Sub() window.Close())
+                                           Next
+                                       End If
                                        For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                            If Not known.Contains(window) AndAlso window.Visible Then
                                                known.Add(window)

@@ -140,9 +140,10 @@ Public Class ProcessTests
         form.SizeOther.Checked = True
         form.SizeText.Text = "6 x 4"
         PressKey(form.SizeText, ChrW(13))
-        Answering(Sub() form.PrintCropPatternToolStripMenuItem.PerformClick(), Accept())
         Dim pattern As String = Path.Combine(destination, "testpattern4x6.jpg")
+        File.Delete(pattern)
         made.Add(pattern)
+        Answering(Sub() form.PrintCropPatternToolStripMenuItem.PerformClick(), Accept())
         Using picture As New Bitmap(pattern)
             Assert.Equal(New Size(1800, 1200), picture.Size)
             Assert.False(White(picture, 900, 10))
