@@ -3,18 +3,8 @@
 ''' opened from the main window's menus.
 ''' </summary>
 Public Class DialogTests
-    Implements IDisposable
+    Inherits MainWindowFixture
 
-    Private ReadOnly form As New PicturePadderForm
-
-    Public Sub New()
-        ResetSettings()
-        form.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        form.Dispose()
-    End Sub
 
     <Fact>
     Sub SettingsOkSavesTheChoicesAndCancelDoesNot()

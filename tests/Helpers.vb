@@ -176,3 +176,22 @@ Friend Module Xmp
     End Function
 
 End Module
+
+''' <summary>
+''' The main window, shown with the default settings, for tests that work through it.
+''' </summary>
+Public MustInherit Class MainWindowFixture
+    Implements IDisposable
+
+    Friend ReadOnly form As New PicturePadderForm
+
+    Protected Sub New()
+        ResetSettings()
+        form.Show()
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        form.Dispose()
+    End Sub
+
+End Class

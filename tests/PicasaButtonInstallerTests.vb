@@ -1,19 +1,12 @@
 Imports System.IO.Compression
 
 Public Class PicasaButtonInstallerTests
-    Implements IDisposable
+    Inherits MainWindowFixture
 
     Private ReadOnly button As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Google", "Picasa2", "buttons", "PicturePadder.pbz")
-    Private ReadOnly form As New PicturePadderForm
 
     Public Sub New()
-        ResetSettings()
-        If File.Exists(button) Then File.Delete(button)
-        form.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        form.Dispose()
+        File.Delete(button)
     End Sub
 
     Private Function ButtonDescription() As String

@@ -3,20 +3,14 @@
 ''' crop pattern.
 ''' </summary>
 Public Class ProcessTests
-    Implements IDisposable
+    Inherits MainWindowFixture
 
-    Private ReadOnly form As New PicturePadderForm
     Private ReadOnly folder As String = NewFolder("Process")
     Private ReadOnly destination As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "New folder")
     Private ReadOnly made As New List(Of String)
 
-    Public Sub New()
-        ResetSettings()
-        form.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        form.Dispose()
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         For Each file As String In made
             IO.File.Delete(file)
         Next

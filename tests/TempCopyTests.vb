@@ -5,20 +5,10 @@ Imports System.Collections.ObjectModel
 ''' listed files never are.
 ''' </summary>
 Public Class TempCopyTests
-    Implements IDisposable
+    Inherits MainWindowFixture
 
-    Private ReadOnly form As New PicturePadderForm
     Private ReadOnly picasa As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Temp", "Picasa3")
     Private ReadOnly own As String = MakeJpeg(Path.Combine(NewFolder("TempCopies"), "own.jpg"), 40, 30)
-
-    Public Sub New()
-        ResetSettings()
-        form.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        form.Dispose()
-    End Sub
 
     ''' <summary>
     ''' Exports copies as Picasa does, into a folder of their own, and lists them with own.
