@@ -114,7 +114,7 @@ Partial Class PicturePadderForm
         '
         'OpenFileDialog
         '
-        Me.OpenFileDialog.Filter = "Images (*.BMP;*.JPG;*.GIF)|*.BMP;*.JPG;*.GIF|All files (*.*)|*.*"
+        Me.OpenFileDialog.Filter = "Images (*.BMP;*.JPG;*.GIF)|*.BMP;*.JPG;*.GIF;*.bmp;*.jpg;*.gif|All files (*.*)|*.*"
         Me.OpenFileDialog.Multiselect = True
         '
         'GroupBox1
