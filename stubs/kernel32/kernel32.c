@@ -152,7 +152,8 @@ static int section_end(ini_file *ini, int header)
 /* The line in the section that sets the key, or -1; value points past its '='. */
 static int find_key(ini_file *ini, int header, const char *key, const char **value)
 {
-    for (int i = header + 1; i < section_end(ini, header); i++) {
+    int end = section_end(ini, header);
+    for (int i = header + 1; i < end; i++) {
         const char *eq = strchr(ini->lines[i], '=');
         if (!eq)
             continue;
