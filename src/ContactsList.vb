@@ -21,6 +21,8 @@ Public Class ContactsList
       Dim row As System.Data.DataRow
       Dim Set1 As New System.Data.DataSet
       Set1.ReadXml(filename)
+      ' A file with no contact elements yet has no contact table, and the lists stay empty.
+      If Set1.Tables("contact") Is Nothing Then Return
 
       For Each row In Set1.Tables("contact").Rows
         cont = New Contact

@@ -158,7 +158,7 @@ Public Class FaceList
   Public Sub AdjustForRotation(ByVal filename As String)
     Dim rotation As Integer = IniReader.GetImageRotation(filename)
 
-    If (rotation <> 0) Then
+    If (rotation > 0) Then
       If IO.File.Exists(filename) Then
         Dim imageobj As System.Drawing.Image = System.Drawing.Image.FromFile(filename)
         For Each face As Face In Me.Faces

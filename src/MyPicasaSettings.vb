@@ -124,7 +124,7 @@ Public Class MyPicasaSettings
             ' Create a binary formatter that we will use
             Dim myBinaryFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
             ' FileMode.Create has already emptied the file. If a later write fails, the error is
-            ' swallowed and the partial file fails on the next read, which falls back to defaults.
+            ' shown and the partial file fails on the next read, which falls back to defaults.
             myBinaryFormatter.Serialize(myStream, PathToContacts)
             myBinaryFormatter.Serialize(myStream, DbasePath)
             myBinaryFormatter.Serialize(myStream, IdTag)
@@ -146,9 +146,10 @@ Public Class MyPicasaSettings
             ' Done writing the data, close the file
             myStream.Close()
         Catch ex As exception
+            MsgBox("Could not write the file " & filename, MsgBoxStyle.Exclamation)
             ' Make sure the stream is closed
             If myStream IsNot Nothing Then
-                ' Write errors are not reported; the values in memory stay as they are.
+                ' The values in memory stay as they are.
                 myStream.Close()
             End If
         End Try

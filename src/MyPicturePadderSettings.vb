@@ -101,8 +101,8 @@ Public Class MyPicturePadderSettings
             SettingsFile.Close()
         Catch ex As Exception
             'Did not succeed in writing the settings file
+            MsgBox("Could not write the file " + filename, MsgBoxStyle.Exclamation)
             If SettingsFile IsNot Nothing Then
-                ' Write failures are swallowed without any message.
                 SettingsFile.Close()
             End If
         End Try

@@ -19,7 +19,7 @@ Public Class PadderDialog
     Public PictureWidth As Double = 4
 
     'For handling duplicate filenames
-    Private outlist As New List(Of String)
+    Private outlist As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
     'For storing contacts
     Private mycontacts As New ContactsList
@@ -87,6 +87,7 @@ Public Class PadderDialog
     Private Sub MyBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MyBackgroundWorker.RunWorkerCompleted
         ' This must be set before Close, or FormClosing would cancel the close again.
         finished = True
+        If e.Error IsNot Nothing Then MsgBox("Could not pad the pictures: " + e.Error.Message, MsgBoxStyle.Exclamation)
         Me.Close()
     End Sub
 
@@ -197,6 +198,7 @@ Public Class PadderDialog
         If finfo.Extension = ".wmf" Then
             Dim mtf As New System.Drawing.Imaging.Metafile(fname)
             g.DrawImage(mtf, New Rectangle(xoffset, yoffset, img.Width, img.Height))
+            mtf.Dispose()
         Else
             g.DrawImage(img, New Rectangle(xoffset, yoffset, img.Width, img.Height))
         End If
@@ -302,8 +304,8 @@ Public Class PadderDialog
         ' Dots are removed from the base name, so the only dot in an output name is the one in
         ' ".jpg".
         infn = infn.Replace(".", "")
-        ' Duplicates are tracked only within this run, and the comparison is case-sensitive. E.g.
-        ' three "IMG" inputs give "IMG", "IMG (1)" and "IMG (2)".
+        ' Duplicates are tracked only within this run, and the comparison ignores case, as Windows'
+        ' file names do. E.g. "IMG", "img" and "IMG" inputs give "IMG", "img (1)" and "IMG (2)".
         If outlist.Contains(infn) Then
             Dim fcount As Integer = 1
             While outlist.Contains(infn + " (" + CStr(fcount) + ")")
@@ -337,6 +339,7 @@ Public Class PadderDialog
         myEncoderParameters.Param(0) = myEncoderParameter
         ' Saved as JPEG at quality 90.
         dimg.Save(outfn, myImageCodecInfo, myEncoderParameters)
+        dimg.Dispose()
 
     End Sub
 
@@ -366,7 +369,8 @@ Public Class PadderDialog
                 Dim dateconv As Date
                 Dim ok As Boolean
                 ok = Date.TryParseExact(retval, "yyyy:MM:dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AllowInnerWhite, dateconv)
-                retval = dateconv.ToString(MyPicturePadderSettings.DateFormatString)
+                ' A date that does not parse, such as a blank one, leaves the result empty too.
+                retval = If(ok, dateconv.ToString(MyPicturePadderSettings.DateFormatString), "")
             Catch ex As Exception
             End Try
         End If

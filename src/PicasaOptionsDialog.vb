@@ -65,7 +65,7 @@ Public Class PicasaOptionsDialog
 
         ' The file name is prefilled only if the file exists. The folder is used separately, so a
         ' missing file still opens the dialog in its folder.
-        If Not ContactsTextBox.Text = "" Then
+        If Not ContactsTextBox.Text = "" AndAlso ContactsTextBox.Text.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 Then
             Dim ContactsFileInfo As New IO.FileInfo(ContactsTextBox.Text)
             If ContactsFileInfo.Exists Then
                 OpenFileObject.FileName = ContactsFileInfo.Name

@@ -594,6 +594,11 @@ Public Class PicturePadderForm
         Dim point As New PointF(CSng(mainimage.Width / 2 - (2 * dpi) / 2 + 5), CSng(mainimage.Height / 2 - (2 * dpi) / 2 + 5))
         g.DrawString(axisdimention, dimfont, backupbrush, point)
         g.Dispose()
+        backbrush.Dispose()
+        pen.Dispose()
+        bigpen.Dispose()
+        dimfont.Dispose()
+        backupbrush.Dispose()
         ' This returns Nothing when no installed encoder reports the requested MIME type.
         Dim myImageCodecInfo As ImageCodecInfo = GetEncoderInfo("image/jpeg")
         ' Create an Encoder object based on the GUID
@@ -603,7 +608,7 @@ Public Class PicturePadderForm
         myEncoderParameters.Param(0) = myEncoderParameter
 
         Dim patternfolder As String = OutFolder.Text.Trim()
-        patternfolder = patternfolder.Trim(New Char() {"\"c})
+        patternfolder = patternfolder.TrimEnd(New Char() {"\"c})
         ' The folder is created before the dialog opens, even if the save is then cancelled.
         If My.Computer.FileSystem.DirectoryExists(patternfolder) = False Then My.Computer.FileSystem.CreateDirectory(patternfolder)
         ' For a 4 x 6 size this gives "testpattern4x6.jpg". For 4 x 16/3 it gives
@@ -617,6 +622,8 @@ Public Class PicturePadderForm
         If savedialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             mainimage.Save(savedialog.FileName, myImageCodecInfo, myEncoderParameters)
         End If
+        savedialog.Dispose()
+        mainimage.Dispose()
     End Sub
 #End Region
 

@@ -90,8 +90,12 @@ Public Class SettingsDialog
         Dim NewFont As New Font(TextFont.Name, ImageFontSize, TextFont.Style, GraphicsUnit.Pixel)
         Dim TextBrush As New SolidBrush(TextColor)
         G.DrawString("Text", NewFont, TextBrush, New RectangleF(0, 0, ColorSwatch.Width, ColorSwatch.Height))
+        If TextExamplePanel.BackgroundImage IsNot Nothing Then TextExamplePanel.BackgroundImage.Dispose()
         TextExamplePanel.BackgroundImage = ColorSwatch
         G.Dispose()
+        Bbrush.Dispose()
+        NewFont.Dispose()
+        TextBrush.Dispose()
     End Sub
     Private Sub SetupDateFromatCombo()
         Dim d As Date = Date.Now

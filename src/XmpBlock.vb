@@ -59,7 +59,7 @@ Public Class XmpBlock
 	Private Shared Function GetXmpBlocks(ByVal fname As String) As List(Of XmpBlock)
 		Dim xmpblocks As New List(Of XmpBlock)
 		If My.Computer.FileSystem.FileExists(fname) = True Then
-			Dim f As New System.IO.FileStream(fname, IO.FileMode.Open)
+			Dim f As New System.IO.FileStream(fname, IO.FileMode.Open, IO.FileAccess.Read)
 			Dim count As Long = 0
 			Dim buf(2) As Byte
 			f.Read(buf, 0, 3)

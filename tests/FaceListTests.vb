@@ -18,7 +18,9 @@ Public Class FaceListTests
         Dim folder As String = NewFolder("Faces")
         Dim picture As String = MakeJpeg(Path.Combine(folder, "a.jpg"), 1000, 500)
         File.WriteAllText(Path.Combine(folder, ".picasa.ini"), "[a.jpg]" & vbCrLf & "faces=rect64(6000200080004000),abc" & vbCrLf & "crop=rect64(40000000c000ffff)" & vbCrLf)
-        Dim face As Face = Assert.Single(New FaceList(picture, True).Faces)
+        Dim plain As New FaceList(picture, True)
+        Dim face As Face = Assert.Single(plain.Faces)
+        Assert.Equal(0, plain.Rotation)
         Assert.Equal({0.25F, CSng(62 / 499), 0.5F, CSng(125 / 499)}, {face.Left, face.Top, face.Right, face.Bottom})
 
         File.AppendAllText(Path.Combine(folder, ".picasa.ini"), "rotate=rotate(1)" & vbCrLf)

@@ -100,7 +100,8 @@ Friend Module Helpers
                                            Next
                                        End If
                                        For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                           If Not known.Contains(window) AndAlso window.Visible Then
+                                           ' The padding dialog closes itself and takes no answer.
+                                           If Not known.Contains(window) AndAlso window.Visible AndAlso Not TypeOf window Is PadderDialog Then
                                                known.Add(window)
                                                ' Answered from the message loop, not inside this Tick, so that
                                                ' the timer goes on ticking while a window the answer opens is up.

@@ -101,6 +101,9 @@ Public Class ProcessTests
     <Fact>
     Sub CaptionsTheDateTakenInTheChosenFormat()
         Dim padded As String = Pad(MakeJpeg(Path.Combine(folder, "dated.jpg"), 600, 300, taken:="2020:05:17 13:45:10"))(0)
+        ' A blank date, as cameras write when the clock is unset, is left out like a missing one.
+        Dim blank() As String = Pad(MakeJpeg(Path.Combine(NewFolder("Blank"), "IMG.jpg"), 600, 300, taken:="    :  :     :  :  "), MakeJpeg(Path.Combine(NewFolder("Undated"), "IMG.jpg"), 600, 300))
+        Assert.Equal(File.ReadAllBytes(blank(1)), File.ReadAllBytes(blank(0)))
         Assert.True(CaptionIs(padded, New Date(2020, 5, 17, 13, 45, 10).ToString(MyPicturePadderSettings.DateFormatString)))
     End Sub
 
@@ -126,7 +129,25 @@ Public Class ProcessTests
     <Fact>
     Sub CaptionsTheXmpRegionsNamesWhenPicasaKeepsNoFaces()
         Dim tagged As String = MakeJpeg(Path.Combine(folder, "tagged.jpg"), 600, 300, xmp:=Packet(PicasaRegions(600, 300, {"Ann Lee", "0.7", "0.4", "0.1", "0.2"}, {"Cy Poe", "0.2", "0.4", "0.1", "0.2"})))
-        Assert.True(CaptionIs(Pad(tagged)(0), "Left To Right : Cy Poe, Ann Lee"))
+        Dim padded As String = Pad(tagged)(0)
+        ' Picasa's contacts file before any contact is in it.
+        Dim contacts As String = Path.Combine(folder, "contacts.xml")
+        File.WriteAllText(contacts, "<contacts>" & vbLf & "</contacts>")
+        MyPicasaSettings.PathToContacts = contacts
+        File.Copy(tagged, Path.Combine(folder, "tagged again.jpg"))
+        Assert.Equal(File.ReadAllBytes(padded), File.ReadAllBytes(Pad(Path.Combine(folder, "tagged again.jpg"))(0)))
+        Assert.True(CaptionIs(padded, "Left To Right : Cy Poe, Ann Lee"))
+    End Sub
+
+    <Fact>
+    Sub SaysSoWhenAPaddedPictureCannotBeSaved()
+        Dim clash As String = Path.Combine(destination, "clash.jpg")
+        Directory.CreateDirectory(clash)
+        Try
+            Answering(Sub() Pad(MakeJpeg(Path.Combine(folder, "clash.jpg"), 400, 400)), Accept())
+        Finally
+            Directory.Delete(clash)
+        End Try
     End Sub
 
     <Fact>

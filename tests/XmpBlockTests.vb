@@ -15,6 +15,10 @@ Public Class XmpBlockTests
         Assert.Equal("Ann Lee", face.Owner)
         Assert.Equal({390, 90, 450, 150}, Coords(face))
         Assert.Equal("A day out", XmpBlock.GetXMpCaption(picture))
+        ' A picture that another program holds open for reading only is read all the same.
+        Using viewer As New FileStream(picture, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.Equal("Ann Lee", Assert.Single(XmpBlock.GetXmpDataBlock(picture).Faces.Faces).Owner)
+        End Using
     End Sub
 
     <Fact>

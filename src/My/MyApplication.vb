@@ -7,7 +7,7 @@ Namespace My
             ' "SOFTWARE" and "Software" are the same key.
             Dim exePath As String = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\ElvaVik\" + My.Application.Info.ProductName, "exe_path", Nothing))
             If exePath Is Nothing Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("Software\ElvaVik\" + My.Application.Info.ProductName)
+                My.Computer.Registry.CurrentUser.CreateSubKey("Software\ElvaVik\" + My.Application.Info.ProductName).Close()
                 SetExePath()
             ElseIf exePath <> My.Application.Info.DirectoryPath Then
                 SetExePath()
