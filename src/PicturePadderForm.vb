@@ -408,15 +408,15 @@ Public Class PicturePadderForm
 #End Region
 #Region "Help"
     Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
-        Help.ShowHelp(CType(Me, Control), HelpProvider1.HelpNamespace)
+        Help.ShowHelp(Me, HelpProvider1.HelpNamespace)
     End Sub
 
     Private Sub IndexToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IndexToolStripMenuItem.Click
-        Help.ShowHelpIndex(CType(Me, Control), HelpProvider1.HelpNamespace)
+        Help.ShowHelpIndex(Me, HelpProvider1.HelpNamespace)
     End Sub
 
     Private Sub SearchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchToolStripMenuItem.Click
-        Help.ShowHelp(CType(Me, Control), HelpProvider1.HelpNamespace, HelpNavigator.Find, "")
+        Help.ShowHelp(Me, HelpProvider1.HelpNamespace, HelpNavigator.Find, "")
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
