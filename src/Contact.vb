@@ -52,7 +52,6 @@ Public Class Contact
 
     Public Property Modified_Time() As String
         Get
-            Dim tsOffset As TimeSpan = My.Computer.Clock.LocalTime - My.Computer.Clock.GmtTime
             ' "s" gives the sortable form yyyy-MM-ddTHH:mm:ss, with no time zone.
             Modified_Time = Format(my_modified_time, "s")
         End Get
