@@ -127,10 +127,9 @@ Public Class SettingsDialog
             ' date. Any exception keeps the previous saved format.
             Try
                 Dim b As String = d.ToString(ns)
-                Dim n As Date = Date.Parse(b)
+                Date.Parse(b)
                 s = ns
             Catch ex As Exception
-                s = s
             End Try
         End If
         Return s
