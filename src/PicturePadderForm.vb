@@ -312,7 +312,7 @@ Public Class PicturePadderForm
         End If
     End Sub
     Private Sub SizeText_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SizeText.KeyPress
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             SetOtherSize(SizeText.Text)
             e.Handled = True
         End If

@@ -160,7 +160,7 @@ Public Class MainWindowTests
         Assert.True(form.SizeText.Enabled)
         For Each typed As String() In {({"6 x 4", "4 X 6"}), ({"4 x 5 x 6", "1 X 1"}), ({"0 x 5", "1 X 1"})}
             form.SizeText.Text = typed(0)
-            PressKey(form.SizeText, ChrW(13))
+            PressKey(form.SizeText, ControlChars.Cr)
             Assert.Equal(typed(1), form.SizeText.Text)
         Next
         form.Size2x2.Checked = True

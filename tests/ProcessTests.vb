@@ -154,7 +154,7 @@ Public Class ProcessTests
     Sub PrintCropPatternSavesThePatternInTheDestination()
         form.SizeOther.Checked = True
         form.SizeText.Text = "6 x 4"
-        PressKey(form.SizeText, ChrW(13))
+        PressKey(form.SizeText, ControlChars.Cr)
         Dim pattern As String = Path.Combine(destination, "testpattern4x6.jpg")
         File.Delete(pattern)
         made.Add(pattern)
