@@ -344,11 +344,11 @@ Public Class PadderDialog
     End Sub
 
     Private Function GetEncoderInfo(ByVal mimeType As String) As ImageCodecInfo
-        Dim encodersz As ImageCodecInfo() = ImageCodecInfo.GetImageEncoders
+        Dim encoders As ImageCodecInfo() = ImageCodecInfo.GetImageEncoders
         Dim i As Integer = 0
-        While i < encodersz.Length
-            If encodersz(i).MimeType = mimeType Then
-                Return encodersz(i)
+        While i < encoders.Length
+            If encoders(i).MimeType = mimeType Then
+                Return encoders(i)
             End If
             i += 1
         End While
