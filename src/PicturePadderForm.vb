@@ -152,27 +152,27 @@ Public Class PicturePadderForm
         End If
     End Sub
     Private Sub RemoveSelectedFiles()
-        Dim nulllist As New List(Of String)
+        Dim removedfiles As New List(Of String)
         ' The selection is copied before anything is removed, because removing an item changes
         ' SelectedItems (Mono's ListBox clears it) and would break a loop over it.
         For Each filename As String In FileList.SelectedItems
-            nulllist.Add(filename)
+            removedfiles.Add(filename)
         Next
-        For Each filename As String In nulllist
+        For Each filename As String In removedfiles
             FileList.Items.Remove(filename)
         Next
-        If nulllist.Count > 0 Then DeleteTemporaryFiles(nulllist)
+        If removedfiles.Count > 0 Then DeleteTemporaryFiles(removedfiles)
         UpdateButtons()
 
     End Sub
     Private Sub ClearAllFiles()
-        Dim nulllist As New List(Of String)
+        Dim removedfiles As New List(Of String)
         ' The paths are copied before Clear so they can still be passed for temp-file deletion.
         For Each filename As String In FileList.Items
-            nulllist.Add(filename)
+            removedfiles.Add(filename)
         Next
         FileList.Items.Clear()
-        If nulllist.Count > 0 Then DeleteTemporaryFiles(nulllist)
+        If removedfiles.Count > 0 Then DeleteTemporaryFiles(removedfiles)
         UpdateButtons()
     End Sub
     Private Sub FileList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileList.SelectedIndexChanged
@@ -495,12 +495,12 @@ Public Class PicturePadderForm
                 files(count) = filename
                 count += 1
             Next
-            Dim picturenumerator As New PadderDialog(files, outputfolder)
+            Dim padder As New PadderDialog(files, outputfolder)
             ' Both sizes are in inches with height no greater than width, as kept by the size
             ' handlers.
-            picturenumerator.PictureWidth = picturewidth
-            picturenumerator.PictureHeight = pictureheight
-            picturenumerator.ShowDialog()
+            padder.PictureWidth = picturewidth
+            padder.PictureHeight = pictureheight
+            padder.ShowDialog()
         End If
         ProcessButton.Enabled = True
     End Sub
@@ -588,17 +588,17 @@ Public Class PicturePadderForm
         Dim dimfontsize As Single = (fontsize / 72) * dpi
         Dim axisdimention As String = pictureheight.ToString("#.###") & " X " & picturewidth.ToString("#.###")
         Dim dimfont As New Font(MyPicturePadderSettings.TextFont.Name, dimfontsize, MyPicturePadderSettings.TextFont.Style, GraphicsUnit.Pixel)
-        Dim backupbrush As New SolidBrush(MyPicturePadderSettings.TextColor)
+        Dim textbrush As New SolidBrush(MyPicturePadderSettings.TextColor)
         ' (2 * dpi) / 2 is one inch. The label sits 5 pixels inside the top-left corner of the
         ' 2-inch square.
         Dim point As New PointF(CSng(mainimage.Width / 2 - (2 * dpi) / 2 + 5), CSng(mainimage.Height / 2 - (2 * dpi) / 2 + 5))
-        g.DrawString(axisdimention, dimfont, backupbrush, point)
+        g.DrawString(axisdimention, dimfont, textbrush, point)
         g.Dispose()
         backbrush.Dispose()
         pen.Dispose()
         bigpen.Dispose()
         dimfont.Dispose()
-        backupbrush.Dispose()
+        textbrush.Dispose()
         ' This returns Nothing when no installed encoder reports the requested MIME type.
         Dim myImageCodecInfo As ImageCodecInfo = GetEncoderInfo("image/jpeg")
         ' Create an Encoder object based on the GUID
